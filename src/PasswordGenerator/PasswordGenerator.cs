@@ -29,7 +29,7 @@ namespace passwordgenerator
         /// System.Random, so the characters picked for a password cannot be predicted from earlier
         /// output.
         /// </summary>
-        private class SecureRandom
+        private class SecureRandom : IDisposable
         {
             private readonly RNGCryptoServiceProvider provider = new RNGCryptoServiceProvider();
 
@@ -66,6 +66,8 @@ namespace passwordgenerator
                 // the result is uniform over 0 to maxValue - 1.
                 return (int) (value % (uint) maxValue);
             }
+
+            public void Dispose() { provider.Dispose(); }
         }
 
         public PasswordGenerator()
@@ -668,14 +670,18 @@ namespace passwordgenerator
             {
                 result.Text = "J'ai besoin de caractères pour un mot de passe";
             }
+            rand.Dispose();
         }
 
         /// <summary>
         /// Puts the current contents of the result box on the clipboard as plain text, then
-        /// relabels the button in the selected language as confirmation.
+        /// relabels the button in the selected language as confirmation. An empty box copies
+        /// nothing and leaves the label as it is.
         /// </summary>
         private void copy_Click(object sender, EventArgs e)
         {
+            // Clipboard.SetText throws on an empty string.
+            if (result.Text == "") { return; }
             System.Windows.Forms.Clipboard.SetText(result.Text, System.Windows.Forms.TextDataFormat.Text);
             // Only "EN", "FR" and "ES" are matched. Any other text in lang leaves the button label
             // unchanged.

@@ -80,6 +80,17 @@ namespace PasswordGenerator.Tests
         }
 
         [Fact]
+        public void CopyWithAnEmptyResultLeavesClipboardAndLabelAlone()
+        {
+            Clipboard.SetText("before");
+            var copy = Find<Button>("copy");
+            copy.PerformClick();
+
+            Assert.Equal("before", Clipboard.GetText());
+            Assert.Equal("Copy", copy.Text);
+        }
+
+        [Fact]
         public void LanguageRelabelsTheControls()
         {
             var lang = Find<DomainUpDown>("lang");
