@@ -37,11 +37,12 @@ namespace PasswordGenerator
                 // Removes blank lines, then trims, so "2.1\r\n\r\n" is stored as "2.1".
                 dictionaryVersion = Regex.Replace(dictionaryVersion, @"^\r?\n?$", string.Empty, RegexOptions.Multiline).Trim(); //Remove Extra whitespace and newlines
 
-                Settings.Default.localDictionaryVer = dictionaryVersion;
-                Settings.Default.Save();
-
                 // Overwrites any list already saved under this name in the temporary folder.
                 client.DownloadFile(new Uri("https://wordlists.example/dictionary/main/dictionary.txt"), tempdir +  "dictionary.txt");
+
+                // The version is recorded only once its file is in place.
+                Settings.Default.localDictionaryVer = dictionaryVersion;
+                Settings.Default.Save();
 
                 client.Dispose();
 
@@ -75,10 +76,10 @@ namespace PasswordGenerator
 
                 dictionaryVersion = Regex.Replace(dictionaryVersion, @"^\r?\n?$", string.Empty, RegexOptions.Multiline).Trim(); //Remove Extra whitespace and newlines
 
+                client.DownloadFile(new Uri("https://wordlists.example/dictionary/main/childdictionary.txt"), tempdir + "childdictionary.txt");
+
                 Settings.Default.localChildDictionaryVer = dictionaryVersion;
                 Settings.Default.Save();
-
-                client.DownloadFile(new Uri("https://wordlists.example/dictionary/main/childdictionary.txt"), tempdir + "childdictionary.txt");
 
                 client.Dispose();
 

@@ -34,14 +34,9 @@ namespace PasswordGenerator
 
                 dictionaryVersion = client.DownloadString("https://wordlists.example/dictionary/main/version.txt");
                 dictionaryVersion = Regex.Replace(dictionaryVersion, @"^\r?\n?$", string.Empty, RegexOptions.Multiline).Trim(); //Remove Extra whitespace and newlines
-                // The fetched version is saved here, whether or not the file download below takes
-                // place.
-                Settings.Default.localDictionaryVer = dictionaryVersion;
-                Settings.Default.Save();
 
-                // A substring test, not equality: any published version that contains the stored
-                // one counts as current.
-                if (!dictionaryVersion.ToString().Contains(currentDictionaryVersion.Trim().ToString()))
+                // Only a published version equal to the stored one counts as current.
+                if (dictionaryVersion != currentDictionaryVersion.Trim())
                 {
                     ServicePointManager.Expect100Continue = true;
                     ServicePointManager.SecurityProtocol = SecurityProtocolType.Tls12;
@@ -49,6 +44,9 @@ namespace PasswordGenerator
                     // copy in the temporary folder is kept.
                     client.DownloadFile(new Uri("https://wordlists.example/dictionary/main/dictionary.txt"), tempdir + "dictionary.txt");
                     client.Dispose();
+                    // The fetched version is saved only once its file is in place.
+                    Settings.Default.localDictionaryVer = dictionaryVersion;
+                    Settings.Default.Save();
 
                     return true;
                 }
@@ -85,17 +83,17 @@ namespace PasswordGenerator
 
                 dictionaryVersion = client.DownloadString("https://wordlists.example/dictionary/main/childversion.txt");
                 dictionaryVersion = Regex.Replace(dictionaryVersion, @"^\r?\n?$", string.Empty, RegexOptions.Multiline).Trim(); //Remove Extra whitespace and newlines
-                Settings.Default.localChildDictionaryVer = dictionaryVersion;
-                Settings.Default.Save();
 
-                // The same substring test as in updateDictionary, applied to the child list's
+                // The same equality test as in updateDictionary, applied to the child list's
                 // version.
-                if (!dictionaryVersion.ToString().Contains(currentDictionaryVersion.Trim().ToString()))
+                if (dictionaryVersion != currentDictionaryVersion.Trim())
                 {
                     ServicePointManager.Expect100Continue = true;
                     ServicePointManager.SecurityProtocol = SecurityProtocolType.Tls12;
                     client.DownloadFile(new Uri("https://wordlists.example/dictionary/main/childdictionary.txt"), tempdir + "childdictionary.txt");
                     client.Dispose();
+                    Settings.Default.localChildDictionaryVer = dictionaryVersion;
+                    Settings.Default.Save();
 
                     return true;
                 }
