@@ -861,7 +861,7 @@ Public NotInheritable Class PasswordGenerator
 
     ''' <summary>
     ''' Nouns get a capital first letter and a trailing "s" appended, with no other plural handling.
-    ''' If the array were emptied, NextRandom(0, -1) would throw ArgumentOutOfRangeException.
+    ''' If the array were emptied, strSimpleNouns(0) would throw IndexOutOfRangeException.
     ''' </summary>
     Public Shared strSimpleNouns() As String = {
         "cult",
@@ -1956,24 +1956,24 @@ Public NotInheritable Class PasswordGenerator
             ' The connector goes in front of the last group only. With a single word it therefore
             ' leads the password.
             If i = NumberOfWords_x_ Then
-                strPassword &= StrConv(strConnectors(NextRandom(0, strConnectors.Length - 1)), vbProperCase)
+                strPassword &= StrConv(strConnectors(NextRandom(0, strConnectors.Length)), vbProperCase)
             End If
 
             ' NextRandom(1, 3) gives 1 or 2, so each test is a coin flip. Overall, a colour is
             ' chosen half the time, and an adjective or digits a quarter of the time each.
             If NextRandom(1, 3) = 1 Then
                 If NextRandom(1, 3) = 1 Then
-                    RandAdj = NextRandom(0, strSimpleAdj.Length - 1)
+                    RandAdj = NextRandom(0, strSimpleAdj.Length)
                     strPassword &= strSimpleAdj(RandAdj).Substring(0, 1).ToUpper & strSimpleAdj(RandAdj).Substring(1).ToLower
                 Else
                     ' Digits come only from 2 to 9. A length of 0 adds none.
                     strPassword &= GetRandomPassword_x_(LengthOfNumbers_x_, "23456789")
                 End If
             Else
-                RandAdj = NextRandom(0, strSimpleColors.Length - 1)
+                RandAdj = NextRandom(0, strSimpleColors.Length)
                 strPassword &= strSimpleColors(RandAdj).Substring(0, 1).ToUpper & strSimpleColors(RandAdj).Substring(1).ToLower
             End If
-            RandomNoun = NextRandom(0, strSimpleNouns.Length - 1)
+            RandomNoun = NextRandom(0, strSimpleNouns.Length)
 
             ' Every noun ends in an appended "s", whether or not the list entry is already plural.
             strPassword &= strSimpleNouns(RandomNoun).Substring(0, 1).ToUpper & strSimpleNouns(RandomNoun).Substring(1).ToLower & "s"
@@ -1988,15 +1988,15 @@ Public NotInheritable Class PasswordGenerator
         Dim strPassword As String = ""
         Dim RandAdj As Integer
 
-        RandAdj = NextRandom(0, strSimpleAdj.Length - 1)
+        RandAdj = NextRandom(0, strSimpleAdj.Length)
 
         ' A length of 0 leaves out the leading digits.
         strPassword &= GetRandomPassword_x_(LengthOfNumbers_x_, "23456789") & "" + strSimpleAdj(RandAdj).Substring(0, 1).ToUpper & strSimpleAdj(RandAdj).Substring(1).ToLower
 
-        RandAdj = NextRandom(0, strSimpleColors.Length - 1)
+        RandAdj = NextRandom(0, strSimpleColors.Length)
         strPassword &= strSimpleColors(RandAdj).Substring(0, 1).ToUpper & strSimpleColors(RandAdj).Substring(1).ToLower
 
-        RandAdj = NextRandom(0, strSimpleNouns.Length - 1)
+        RandAdj = NextRandom(0, strSimpleNouns.Length)
         strPassword &= strSimpleNouns(RandAdj).Substring(0, 1).ToUpper & strSimpleNouns(RandAdj).Substring(1).ToLower & "s"
 
         Return strPassword
@@ -2010,12 +2010,12 @@ Public NotInheritable Class PasswordGenerator
         Dim RandNoun As Integer
 
         For i As Integer = 1 To NumberOfWords_x_
-            RandNoun = NextRandom(0, strSimpleNouns.Length - 1)
+            RandNoun = NextRandom(0, strSimpleNouns.Length)
 
             ' With a single word, the connector comes first. For example, with 2 digits:
             ' "Into58Hats".
             If i = NumberOfWords_x_ Then
-                strPassword &= StrConv(strConnectors(NextRandom(0, strConnectors.Length - 1)), vbProperCase)
+                strPassword &= StrConv(strConnectors(NextRandom(0, strConnectors.Length)), vbProperCase)
             End If
 
             strPassword &= GetRandomPassword_x_(LengthOfNumbers_x_, "23456789") & "" + strSimpleNouns(RandNoun).Substring(0, 1).ToUpper & strSimpleNouns(RandNoun).Substring(1).ToLower & "s"
@@ -2032,7 +2032,7 @@ Public NotInheritable Class PasswordGenerator
         Dim RandWord As Integer
 
         For i As Integer = 1 To NumberOfWords_x_
-            RandWord = NextRandom(0, strWordsSimple.Length - 1)
+            RandWord = NextRandom(0, strWordsSimple.Length)
 
             strPassword &= strWordsSimple(RandWord).Substring(0, 1).ToUpper & strWordsSimple(RandWord).Substring(1).ToLower
         Next

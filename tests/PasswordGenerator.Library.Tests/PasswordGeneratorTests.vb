@@ -90,6 +90,34 @@ Public Class PasswordGeneratorTests
     End Sub
 
     <Fact>
+    Public Sub EachGeneratorPicksTheLastEntryOfEveryListItUses()
+        Dim saved()() As String = {strSimpleNouns, strSimpleAdj, strSimpleColors, strConnectors, strWordsSimple}
+        ' Two entries a list; with no digits asked for, a "1" comes only from a list's last entry.
+        strSimpleNouns = {"n0", "n1"}
+        strSimpleAdj = {"a0", "a1"}
+        strSimpleColors = {"c0", "c1"}
+        strConnectors = {"k0", "k1"}
+        strWordsSimple = {"w0", "w1"}
+        Try
+            Dim drawn = Function(generate As Func(Of String)) String.Concat(Enumerable.Range(1, 100).Select(Function(i) generate()))
+            Dim colorNoun As String = drawn(Function() GenerateSimpleColorNounPassword(2, 0))
+            Dim adjColorNoun As String = drawn(Function() GenerateSimpleAdjColorNounPassword(0))
+            Dim noun As String = drawn(Function() GenerateSimpleNounPassword_x_(1, 0))
+
+            Assert.All({"K1", "A1", "C1", "N1"}, Sub(last) Assert.Contains(last, colorNoun))
+            Assert.All({"A1", "C1", "N1"}, Sub(last) Assert.Contains(last, adjColorNoun))
+            Assert.All({"K1", "N1"}, Sub(last) Assert.Contains(last, noun))
+            Assert.Contains("W1", drawn(Function() GenerateSimpleWordPassword_x_(1, 0)))
+        Finally
+            strSimpleNouns = saved(0)
+            strSimpleAdj = saved(1)
+            strSimpleColors = saved(2)
+            strConnectors = saved(3)
+            strWordsSimple = saved(4)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub DigitsAreTwoToNineInNounAndColourStylesAndZeroToNineAfterWords()
         Dim digit As Func(Of Char, Boolean) = AddressOf Char.IsDigit
 
