@@ -1,6 +1,6 @@
 ''' <summary>
-''' Tests of the memorable-password library. One class, so that the test that swaps strPhrases runs
-''' alone.
+''' Tests of the memorable-password library. One class, so that the tests that swap the shared lists
+''' run alone.
 ''' </summary>
 Public Class PasswordGeneratorTests
 
