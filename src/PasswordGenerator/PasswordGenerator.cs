@@ -99,9 +99,9 @@ namespace passwordgenerator
 
             // Generating puts the copy button back to its plain label, so a "copied" label is
             // never left next to a password that has not been copied.
-            if((string) lang.Text == "EN") {copy.Text = "Copy";}
-            if((string) lang.Text == "FR") {copy.Text = "Copier";}
-            if((string) lang.Text == "ES") {copy.Text = "Copiar";}
+            if(lang.Text == "EN") {copy.Text = "Copy";}
+            if(lang.Text == "FR") {copy.Text = "Copier";}
+            if(lang.Text == "ES") {copy.Text = "Copiar";}
 
             int is_letter = 0;
             int is_num = 0;
@@ -685,9 +685,9 @@ namespace passwordgenerator
             System.Windows.Forms.Clipboard.SetText(result.Text, System.Windows.Forms.TextDataFormat.Text);
             // Only "EN", "FR" and "ES" are matched. Any other text in lang leaves the button label
             // unchanged.
-            if((string) lang.Text == "EN") {copy.Text = "Password Copied";}
-            if((string) lang.Text == "FR") {copy.Text = "Mot de passe Copie";}
-            if((string) lang.Text == "ES") {copy.Text = "Contrasena Copiada";}
+            if(lang.Text == "EN") {copy.Text = "Password Copied";}
+            if(lang.Text == "FR") {copy.Text = "Mot de passe Copie";}
+            if(lang.Text == "ES") {copy.Text = "Contrasena Copiada";}
         }
 
         /// <summary>
@@ -698,7 +698,7 @@ namespace passwordgenerator
         {
             // lang.Text is compared with the exact item strings added in InitializeComponent.
             // Those items and these checks must stay in step.
-            if((string) lang.Text == "EN")
+            if(lang.Text == "EN")
             {
                 letter.Text = "Letters (Up and Low)";
                 num.Text = "Numbers";
@@ -710,7 +710,7 @@ namespace passwordgenerator
                 langtext.Text = "Language";
             }
 
-            if((string) lang.Text == "FR")
+            if(lang.Text == "FR")
             {
                 letter.Text = "Lettres (Maj et Min)";
                 num.Text = "Chiffres";
@@ -721,7 +721,7 @@ namespace passwordgenerator
                 langtext.Text = "Langue";
             }
 
-            if ((string) lang.Text == "ES")
+            if (lang.Text == "ES")
             {
                 letter.Text = "Letras (Mayús y Minús)";
                 num.Text = "Cifras";
