@@ -1875,11 +1875,10 @@ Public NotInheritable Class PasswordGenerator
     ''' The same single character is placed on both sides. For example, "abc" becomes "#abc#".
     ''' </summary>
     Public Shared Function ConvertToSpecial_x_(ByVal strPassword_x_ As String) As String
-        Dim tempstr, specialstr As String
+        Dim specialstr As String
         ' A one-character draw from an eight-symbol set.
         specialstr = GetRandomPassword_x_(1, "@#$!%-=+")
-        tempstr = specialstr & strPassword_x_ & specialstr
-        Return tempstr
+        Return specialstr & strPassword_x_ & specialstr
     End Function
 
     ''' <summary>
@@ -1920,8 +1919,8 @@ Public NotInheritable Class PasswordGenerator
 
     Public Shared Function GenerateSimplePassword() As String
         ' NextRandom excludes its upper bound, so this is 1 to 3. Every branch below passes it as
-        ' the digit-count argument, not as a word count.
-        Dim NumberOfWords = NextRandom(1, 4)
+        ' the digit-count argument.
+        Dim LengthOfNumbers = NextRandom(1, 4)
         ' This yields 1 to 5, so Case Else covers only 5. The adjective-colour-noun style is
         ' therefore chosen for both 3 and 5, which is 2 draws in 5.
         Dim RandPasswordTypeChoice = NextRandom(1, 6)
@@ -1929,17 +1928,17 @@ Public NotInheritable Class PasswordGenerator
         Select Case RandPasswordTypeChoice
             Case 1
                 ' One noun with digits, for example "47Dogs" when the digit count is 2.
-                Return GenerateSimpleNounPassword_x_(1, NumberOfWords)
+                Return GenerateSimpleNounPassword_x_(1, LengthOfNumbers)
             Case 2
                 ' Two nouns with a connector before the second, for example "34DogsUnder78Cats".
-                Return GenerateSimpleNounPassword_x_(2, NumberOfWords)
+                Return GenerateSimpleNounPassword_x_(2, LengthOfNumbers)
             Case 3
-                Return GenerateSimpleAdjColorNounPassword(NumberOfWords)
+                Return GenerateSimpleAdjColorNounPassword(LengthOfNumbers)
             Case 4
                 ' Two groups, each a colour, an adjective or digits followed by a noun.
-                Return GenerateSimpleColorNounPassword(2, NumberOfWords)
+                Return GenerateSimpleColorNounPassword(2, LengthOfNumbers)
             Case Else
-                Return GenerateSimpleAdjColorNounPassword(NumberOfWords)
+                Return GenerateSimpleAdjColorNounPassword(LengthOfNumbers)
 
         End Select
     End Function
